@@ -107,12 +107,12 @@ Public Class Boite_dialogue
         If filmopen.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             'get the name of the film
-            If Not Mid(filmopen.FileName, filmopen.FileName.LastIndexOf("\") + 2, Len(filmopen.FileName)) = "" Then
+            If Not Mid(filmopen.FileName, filmopen.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, Len(filmopen.FileName)) = "" Then
 
                 ' Mid is 1-based and LastIndexOf is 0-based, so +2 starts just after the last
-                ' backslash. For "C:\files\clip.mp4" LastIndexOf is 8 and Mid starts at 10, giving
-                ' "clip.mp4".
-                Name_video_TextBox.Text = Mid(filmopen.FileName, filmopen.FileName.LastIndexOf("\") + 2, Len(filmopen.FileName))
+                ' separator (a backslash on Windows). For "C:\files\clip.mp4" LastIndexOf is 8 and Mid
+                ' starts at 10, giving "clip.mp4".
+                Name_video_TextBox.Text = Mid(filmopen.FileName, filmopen.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 2, Len(filmopen.FileName))
                 Title_video_textbox.Text = Replace(Name_video_TextBox.Text, ".mp4", "")
                 dossier_film = filmopen.FileName
 
@@ -336,7 +336,7 @@ Public Class Boite_dialogue
         console_control = "Checked files ok ..."
         Control_label.Text = console_control
 
-        If File.Exists(dossier_vcc & "Files\banner.png") Then
+        If File.Exists(dossier_vcc & "files\banner.png") Then
 
             console_control += Chr(13) & "Files banner.png -> ok"
             Control_label.Text = console_control
@@ -353,7 +353,7 @@ Public Class Boite_dialogue
 
         End If
 
-        If File.Exists(dossier_vcc & "Files\icon.png") Then
+        If File.Exists(dossier_vcc & "files\icon.png") Then
 
             console_control += Chr(13) & "Files icon.png -> ok"
             Control_label.Text = console_control
@@ -371,7 +371,7 @@ Public Class Boite_dialogue
 
         End If
 
-        If File.Exists(dossier_vcc & "Files\audio.wav") Then
+        If File.Exists(dossier_vcc & "files\audio.wav") Then
 
             console_control += Chr(13) & "Files audio.wav -> ok"
             Control_label.Text = console_control

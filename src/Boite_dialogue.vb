@@ -346,7 +346,7 @@ Public Class Boite_dialogue
             console_control += Chr(13) & "Files banner.png -> no"
             Control_label.Text = console_control
 
-            console_control = "Conversion aborted"
+            console_control += Chr(13) & "Conversion aborted"
             Control_label.Text = console_control
 
             Exit Sub

@@ -37,8 +37,9 @@ Public Class ConversionTests
         Dim window = Convert("clip.mp4", "flat")
 
         Assert.EndsWith("Video converted successfully!", Log(window))
-        Assert.Contains("UniqueId                : 0x" & window.Control("ID_textbox").Text, Cia("flat"))
-        Assert.Matches("JPGV 27 \d+ 2D", Cia("flat"))
+        Dim package = Cia("flat")
+        Assert.Contains("UniqueId                : 0x" & window.Control("ID_textbox").Text, package)
+        Assert.Matches("JPGV 27 \d+ 2D", package)
         Assert.Empty(Directory.GetFiles(Base & "stuffs/temp"))
         Assert.Empty(Directory.GetFiles(Base & "tmp"))
     End Sub
@@ -61,8 +62,9 @@ Public Class ConversionTests
         Assert.DoesNotContain("error", Log(window))
         ' ffmpeg marks each frame with its "Lavc" comment, which jpegtran -copy none drops; only
         ' the audio keeps one.
-        Dim frames = Integer.Parse(Text.RegularExpressions.Regex.Match(Cia("compressed"), "JPGV 27 (\d+)").Groups(1).Value)
-        Assert.True(Text.RegularExpressions.Regex.Matches(Cia("compressed"), "Lavc").Count < frames)
+        Dim package = Cia("compressed")
+        Dim frames = Integer.Parse(Text.RegularExpressions.Regex.Match(package, "JPGV 27 (\d+)").Groups(1).Value)
+        Assert.True(Text.RegularExpressions.Regex.Matches(package, "Lavc").Count < frames)
     End Sub
 
     <Fact>

@@ -182,12 +182,12 @@ Public Class Boite_dialogue
 
     Private Sub Name_video_TextBox_Leave(sender As Object, e As EventArgs) Handles Name_video_TextBox.Leave
 
-        ' Typing a name resets the path to the base folder, dropping any folder picked in the
-        ' dialog.
+        ' A typed name stays in the folder of the video: the one chosen in the dialog, or the base
+        ' folder when the dialog was cancelled.
         If Name_video_TextBox.Text = "" Then Name_video_TextBox.Text = "Video.mp4"
 
         'define the directory of the film
-        dossier_film = dossier_vcc & Name_video_TextBox.Text
+        dossier_film = Path.Combine(Path.GetDirectoryName(dossier_film), Name_video_TextBox.Text)
 
     End Sub
 
@@ -317,6 +317,7 @@ Public Class Boite_dialogue
 
         'get the ExitCode of the process
         ErrorLevel = p.ExitCode
+        p.Dispose()
 
     End Sub
 
@@ -396,7 +397,7 @@ Public Class Boite_dialogue
         Dim indexfiles As Integer
 
         'mp4 video case
-        If Name_video_TextBox.Text.Contains(".mp4") Then
+        If LCase(Name_video_TextBox.Text).Contains(".mp4") Then
 
 
             console_control += Chr(13) & "Starting video extraction through ffmpeg, please wait..."
@@ -631,8 +632,8 @@ Public Class Boite_dialogue
             If File.Exists(dossier_vcc & "romfs\video.jpgv") Then My.Computer.FileSystem.RenameFile(dossier_vcc & "romfs\video.jpgv", "video.jpgv.bak")
 
             ' Every name without ".mp4", including one typed by hand, lands here. The chosen file
-            ' is moved, not copied, so it leaves its original folder.
-            System.IO.File.Move(dossier_film, dossier_vcc & "romfs\video.jpgv")
+            ' is copied, so it stays in its original folder.
+            System.IO.File.Copy(dossier_film, dossier_vcc & "romfs\video.jpgv")
 
         End If
 
@@ -659,7 +660,7 @@ Public Class Boite_dialogue
                 ' Moves the encoded video out of romfs into saved.jpgv. Left in romfs, the next
                 ' run's backup rotation would turn it into video.jpgv.bak and the run after would
                 ' delete it.
-                System.IO.File.Move(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv")
+                My.Computer.FileSystem.MoveFile(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv", True)
             End If
 
             Exit Sub
@@ -682,7 +683,7 @@ Public Class Boite_dialogue
             Control_label.Text = console_control
 
             If File.Exists(dossier_vcc & "romfs\video.jpgv") Then
-                System.IO.File.Move(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv")
+                My.Computer.FileSystem.MoveFile(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv", True)
             End If
 
             Exit Sub
@@ -709,7 +710,7 @@ Public Class Boite_dialogue
             Control_label.Text = console_control
 
             If File.Exists(dossier_vcc & "romfs\video.jpgv") Then
-                System.IO.File.Move(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv")
+                My.Computer.FileSystem.MoveFile(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv", True)
             End If
 
             Exit Sub
@@ -742,7 +743,7 @@ Public Class Boite_dialogue
             Control_label.Text = console_control
 
             If File.Exists(dossier_vcc & "romfs\video.jpgv") Then
-                System.IO.File.Move(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv")
+                My.Computer.FileSystem.MoveFile(dossier_vcc & "romfs\video.jpgv", dossier_vcc & "saved.jpgv", True)
             End If
 
             Exit Sub

@@ -42,6 +42,11 @@ Public Class ConversionTests
         Assert.Matches("JPGV 27 \d+ 2D", package)
         Assert.Empty(Directory.GetFiles(Base & "stuffs/temp"))
         Assert.Empty(Directory.GetFiles(Base & "tmp"))
+
+        ' An upper-case extension is an .mp4 too.
+        File.Copy(Base & "files/clip.mp4", Base & "files/UPPER.MP4", True)
+        Convert("UPPER.MP4", "upper")
+        Assert.Matches("JPGV 27 \d+ 2D", Cia("upper"))
     End Sub
 
     <Fact>
@@ -74,7 +79,7 @@ Public Class ConversionTests
 
         Assert.EndsWith("Video converted successfully!", Log(window))
         Assert.Contains("JPGV 27 1 2D update", Cia("updated"))
-        Assert.False(File.Exists(Base & "files/update.jpgv"))
+        Assert.Equal("JPGV 27 1 2D update", File.ReadAllText(Base & "files/update.jpgv"))
     End Sub
 
     <Fact>
@@ -92,7 +97,7 @@ Public Class ConversionTests
         Assert.EndsWith("An error occurred in ffmpeg, conversion aborted", Log(Convert("broken.mp4", "broken")))
 
         File.WriteAllText(Base & "files/kept.jpgv", "JPGV 27 1 2D kept")
-        File.Delete(Base & "saved.jpgv")
+        File.WriteAllText(Base & "saved.jpgv", "an earlier run's")
         File.Move(Base & "stuffs/makerom.exe", Base & "makerom.exe.away")
         Try
             Assert.EndsWith("an error occurred in makerom, conversion aborted", Log(Convert("kept.jpgv", "kept")))
@@ -107,6 +112,8 @@ Public Class ConversionTests
         File.WriteAllText(Base & "files/watched.jpgv", "JPGV 27 1 2D watched")
         Dim window = NewWindow()
         window.Show(Base & "files/watched.jpgv")
+        ' Tabbing through the name field keeps the chosen folder.
+        window.Click("Name_video_TextBox_Leave")
         Dim path = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", Base & "logging:" & path)
         Environment.SetEnvironmentVariable("CMD_LOG", Base & "watch.log")

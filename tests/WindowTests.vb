@@ -65,6 +65,7 @@ Public Class WindowTests
     <Fact>
     Public Sub Fields_LeavingAFieldPutsItInRange()
         Dim window = NewWindow()
+        window.Show()
         For Each leave In {
                 ({"Quality_video_TextBox", "45", "32"}), ({"Quality_video_TextBox", "00", "1"}),
                 ({"Quality_video_TextBox", "", "1"}), ({"Quality_video_TextBox", "12", "12"}),

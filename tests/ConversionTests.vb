@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 5 to 10: the .cia built from an .mp4 (flat, 3D, extra compression) or a .jpgv, the error
+''' The .cia built from an .mp4 (flat, 3D, extra compression) or a .jpgv, the error
 ''' paths, and Watch, through Enter_bouton_Click and Watch_bouton_Click with cmd.exe and the tools
 ''' of stuffs/.
 ''' </summary>

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 4: the window's defaults, the choice of the video, the ID and the field rules.</summary>
+''' <summary>The window's defaults, the choice of the video, the ID and the field rules.</summary>
 Public Class WindowTests
 
     <Fact>

@@ -32,7 +32,7 @@ Partial Class Boite_dialogue
         Me.Quality_video_TextBox = New System.Windows.Forms.TextBox()
         Me.Type_video_label = New System.Windows.Forms.Label()
         Me.Extra_conv_label = New System.Windows.Forms.Label()
-        Me.Extra_conv_textbox = New System.Windows.Forms.CheckBox()
+        Me.Extra_conv_bouton = New System.Windows.Forms.CheckBox()
         Me.ID_label = New System.Windows.Forms.Label()
         Me.ID_textbox = New System.Windows.Forms.TextBox()
         Me.Title_label = New System.Windows.Forms.Label()
@@ -132,16 +132,16 @@ Partial Class Boite_dialogue
         Me.Extra_conv_label.TabIndex = 9
         Me.Extra_conv_label.Text = "Extra compression :"
         '
-        'Extra_conv_textbox
+        'Extra_conv_bouton
         '
-        Me.Extra_conv_textbox.Appearance = System.Windows.Forms.Appearance.Button
-        Me.Extra_conv_textbox.Location = New System.Drawing.Point(118, 138)
-        Me.Extra_conv_textbox.Name = "Extra_conv_textbox"
-        Me.Extra_conv_textbox.Size = New System.Drawing.Size(208, 20)
-        Me.Extra_conv_textbox.TabIndex = 5
-        Me.Extra_conv_textbox.Text = "OFF"
-        Me.Extra_conv_textbox.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.Extra_conv_textbox.UseVisualStyleBackColor = True
+        Me.Extra_conv_bouton.Appearance = System.Windows.Forms.Appearance.Button
+        Me.Extra_conv_bouton.Location = New System.Drawing.Point(118, 138)
+        Me.Extra_conv_bouton.Name = "Extra_conv_bouton"
+        Me.Extra_conv_bouton.Size = New System.Drawing.Size(208, 20)
+        Me.Extra_conv_bouton.TabIndex = 5
+        Me.Extra_conv_bouton.Text = "OFF"
+        Me.Extra_conv_bouton.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Extra_conv_bouton.UseVisualStyleBackColor = True
         '
         'ID_label
         '
@@ -285,7 +285,7 @@ Partial Class Boite_dialogue
         Me.Controls.Add(Me.ID_label)
         Me.Controls.Add(Me.ID_textbox)
         Me.Controls.Add(Me.Extra_conv_label)
-        Me.Controls.Add(Me.Extra_conv_textbox)
+        Me.Controls.Add(Me.Extra_conv_bouton)
         Me.Controls.Add(Me.Type_video_label)
         Me.Controls.Add(Me.Quality_video_label)
         Me.Controls.Add(Me.Quality_video_TextBox)
@@ -315,7 +315,7 @@ Partial Class Boite_dialogue
     Friend WithEvents Quality_video_TextBox As TextBox
     Friend WithEvents Type_video_label As Label
     Friend WithEvents Extra_conv_label As Label
-    Friend WithEvents Extra_conv_textbox As CheckBox
+    Friend WithEvents Extra_conv_bouton As CheckBox
     Friend WithEvents ID_label As Label
     Friend WithEvents ID_textbox As TextBox
     Friend WithEvents Title_label As Label

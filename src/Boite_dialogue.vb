@@ -61,7 +61,7 @@ Public Class Boite_dialogue
         ' is left empty.
         Frame_video_TextBox.Text = 27
         Quality_video_TextBox.Text = 1
-        Extra_conv_textbox.Checked = False
+        Extra_conv_bouton.Checked = False
 
 
         'Define video name & title video
@@ -164,12 +164,12 @@ Public Class Boite_dialogue
 
     End Sub
 
-    Private Sub Extra_conv_textbox_CheckedChanged(sender As Object, e As EventArgs) Handles Extra_conv_textbox.CheckedChanged
+    Private Sub Extra_conv_bouton_CheckedChanged(sender As Object, e As EventArgs) Handles Extra_conv_bouton.CheckedChanged
 
-        If Extra_conv_textbox.Checked = False Then
-            Extra_conv_textbox.Text = "OFF"
+        If Extra_conv_bouton.Checked = False Then
+            Extra_conv_bouton.Text = "OFF"
         Else
-            Extra_conv_textbox.Text = "ON"
+            Extra_conv_bouton.Text = "ON"
         End If
 
     End Sub
@@ -458,7 +458,7 @@ Public Class Boite_dialogue
             End If
 
             'video optimization with jpegtran if selected
-            If Extra_conv_textbox.Checked = True Then
+            If Extra_conv_bouton.Checked = True Then
 
                 console_control += Chr(13) & "Starting video optimization through jpegtran, please wait..."
                 Control_label.Text = console_control

@@ -18,7 +18,7 @@ Public Class ConversionTests
         Dim window = NewWindow()
         window.Show(Base & "files/" & video)
         CType(window.Control("Type_video_Bouton"), CheckBox).Checked = threeD
-        CType(window.Control("Extra_conv_textbox"), CheckBox).Checked = extra
+        CType(window.Control("Extra_conv_bouton"), CheckBox).Checked = extra
         window.Control("Title_video_textbox").Text = title
         window.Click("Enter_bouton_Click")
         Return window

@@ -46,7 +46,7 @@ Public Class WindowTests
         Assert.Equal("3D ON", threeD.Text)
         threeD.Checked = False
         Assert.Equal("3D OFF", threeD.Text)
-        Dim extra = CType(window.Control("Extra_conv_textbox"), CheckBox)
+        Dim extra = CType(window.Control("Extra_conv_bouton"), CheckBox)
         extra.Checked = True
         Assert.Equal("ON", extra.Text)
         extra.Checked = False

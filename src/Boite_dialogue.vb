@@ -65,9 +65,7 @@ Public Class Boite_dialogue
 
 
         'Define video name & title video
-        Dim Video_sans_junk = Replace(Name_video_TextBox.Text, ".mp4", "")
-        Dim Video_sansjunk_sansespaces = Replace(Video_sans_junk, " ", "_")
-        Title_video_textbox.Text = Video_sansjunk_sansespaces
+        Title_video_textbox.Text = Replace(Replace(Name_video_TextBox.Text, ".mp4", ""), " ", "_")
 
         'Define Author default name
         Author_textbox.Text = Environment.UserName
@@ -261,8 +259,7 @@ Public Class Boite_dialogue
         If Title_video_textbox.Text = "" Then Title_video_textbox.Text = "Video"
 
         'erase spaces
-        Dim Video_sansjunk_sansespaces = Replace(Title_video_textbox.Text, " ", "_")
-        Title_video_textbox.Text = Video_sansjunk_sansespaces
+        Title_video_textbox.Text = Replace(Title_video_textbox.Text, " ", "_")
 
     End Sub
 
@@ -271,8 +268,7 @@ Public Class Boite_dialogue
         If Author_textbox.Text = "" Then Author_textbox.Text = "Author"
 
         'erase spaces
-        Dim Video_sansjunk_sansespaces = Replace(Author_textbox.Text, " ", "_")
-        Author_textbox.Text = Video_sansjunk_sansespaces
+        Author_textbox.Text = Replace(Author_textbox.Text, " ", "_")
 
     End Sub
 
